@@ -1,0 +1,1 @@
+<%@ Page AutoEventWireup="false" Inherits="PlexityHide.GTP.WEB.GTPImg" %>
