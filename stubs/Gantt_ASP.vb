@@ -140,7 +140,7 @@ Namespace PlexityHide.GTP.WEB
         ' A cell of the grid: its content in a box of the row's height, cut to the column's width
         ' where the columns' widths are used.
         Private Sub AppendCell(ByVal html As StringBuilder, ByVal tag As String, ByVal style As String, ByVal height As Integer, ByVal column As GridColumn, ByVal content As Object)
-            html.AppendFormat("<{0}><div style=""height:{1}px;overflow:hidden;white-space:nowrap;{2}", tag, height, style)
+            html.AppendFormat("<{0}><div style=""height:{1}px;overflow:hidden;white-space:nowrap;padding:0 3px;{2}", tag, height, style)
             If UseColumnWidths Then html.AppendFormat("width:{0}px;", column.Width)
             html.AppendFormat(""">{0}</div></{1}>", content, tag)
         End Sub
@@ -163,7 +163,7 @@ Namespace PlexityHide.GTP.WEB
                     If f.Italic Then style &= "font-style:italic;"
                     If f.Underline Then style &= "text-decoration:underline;"
                     If layout.BackgroundUse Then style &= "background-color:" & Css(layout.BackgroundColor) & ";"
-                    If columns(c).Tree Then style &= "padding-left:" & (node.Depth * 12) & "px;"
+                    If columns(c).Tree Then style &= "padding-left:" & (3 + node.Depth * 12) & "px;"
                     AppendCell(html, "td", style, aGrid.RowHeight, columns(c), node.GetCell(c).Content.Value)
                 Next
                 html.Append("</tr>")
