@@ -20,30 +20,24 @@ Public Class PageTests
         Assert.Equal(gantts, Regex.Matches(html, "<div id=""Gantt_ASP\d""").Count)
     End Sub
 
+    ' A PNG file named by filename is sent and deleted; asked for again, its name is unknown.
     <Theory>
     <InlineData("001_PlexityHide")>
     <InlineData("002_Sample2")>
     <InlineData("003_MainSample")>
     <InlineData("004_PlexityHide")>
-    Public Sub GTPImgSendsPngFileThenDeletesIt(ByVal part As String)
+    Public Sub GTPImgSendsPngFileOnceThenNothing(ByVal part As String)
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
         Using bmp As New Bitmap(3, 2)
             bmp.Save(file, ImageFormat.Png)
         End Using
+        Dim page As String = Url(part & "/PlexityHide/GTP/WEB/GTPImg.aspx?filename=" & file)
         Using client As New WebClient
-            Dim data() As Byte = client.DownloadData(Url(part & "/PlexityHide/GTP/WEB/GTPImg.aspx?filename=" & file))
+            Dim data() As Byte = client.DownloadData(page)
             Assert.Equal("image/png", client.ResponseHeaders("Content-Type"))
             Assert.Equal(New Size(3, 2), New Bitmap(New MemoryStream(data)).Size)
+            Assert.False(IO.File.Exists(file))
+            Assert.Empty(client.DownloadData(page))
         End Using
-        Assert.False(IO.File.Exists(file))
-    End Sub
-
-    <Theory>
-    <InlineData("001_PlexityHide")>
-    <InlineData("002_Sample2")>
-    <InlineData("003_MainSample")>
-    <InlineData("004_PlexityHide")>
-    Public Sub GTPImgAnswersEmptyForUnknownName(ByVal part As String)
-        Assert.Equal("", GetPage(part & "/PlexityHide/GTP/WEB/GTPImg.aspx?filename=" & Path.Combine(Path.GetTempPath(), "missing.png")))
     End Sub
 End Class
