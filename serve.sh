@@ -32,15 +32,12 @@ http {
     listen 127.0.0.1:$PORT;
     root $ROOT;
     location / {
-      include /etc/nginx/fastcgi_params;
-      fastcgi_param SCRIPT_FILENAME \$document_root\$fastcgi_script_name;
-      fastcgi_param PATH_INFO "";
+      include /etc/nginx/fastcgi.conf;
       fastcgi_pass unix:$TMP/fastcgi.sock;
     }
   }
 }
 CONF
-export MONO_IOMAP=all
 fastcgi-mono-server4 --applications="$APPS" --socket=unix --filename="$TMP/fastcgi.sock" \
   --logfile="$TMP/fastcgi.log" --printlog=false > "$TMP/fastcgi.out" 2>&1 &
 FCGI=$!

@@ -117,7 +117,6 @@ Namespace PlexityHide.GTP.WEB
         Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
             MyBase.OnPreRender(e)
             Gantt.DateScaler.TimeSpanSet(StartTime, StopTime)
-            Page.ClientScript.GetPostBackEventReference(Me, "")
         End Sub
 
         Protected Overrides Sub AddAttributesToRender(ByVal writer As HtmlTextWriter)
@@ -176,10 +175,10 @@ Namespace PlexityHide.GTP.WEB
         Private Sub RenderChart(ByVal html As StringBuilder)
             Dim scaler As DateScaler = Gantt.DateScaler
             Dim rows As List(Of GridNode) = Gantt.Grid.Rows()
-            Dim rowHeight As Integer = Gantt.Grid.RowHeight
+            Dim bands As List(Of Rectangle) = rows.Select(Function(node) GanttRow.FromGridNode(node).Rect()).ToList()
             Dim top As Integer = Gantt.DateScalerHeight
             Dim width As Integer = scaler.Width
-            Dim height As Integer = top + Math.Max(1, rows.Count) * rowHeight
+            Dim height As Integer = top + Math.Max(1, rows.Count) * Gantt.Grid.RowHeight
             Dim areas As New StringBuilder
             Dim itemRects As New Dictionary(Of TimeItem, Rectangle)
             Dim ms As New MemoryStream
@@ -195,15 +194,14 @@ Namespace PlexityHide.GTP.WEB
                     End While
                 End If
                 For r As Integer = 0 To rows.Count - 1
-                    Dim band As New Rectangle(0, top + r * rowHeight, width, rowHeight)
                     Using brush As New SolidBrush(If(Gantt.DrawPyjamas AndAlso r Mod 2 = 1, Gantt.PyjamasColor, Gantt.TimeItemArea.BackColor))
-                        g.FillRectangle(brush, band)
+                        g.FillRectangle(brush, bands(r))
                     End Using
                     Dim layers As List(Of Layer) = GanttRow.FromGridNode(rows(r)).Layers
                     For l As Integer = 0 To layers.Count - 1
                         For i As Integer = 0 To layers(l).TimeItems.Count - 1
                             Dim item As TimeItem = layers(l).TimeItems(i)
-                            Dim rect As Rectangle = DrawTimeItem(g, item, band, textFont)
+                            Dim rect As Rectangle = DrawTimeItem(g, item, bands(r), textFont)
                             itemRects(item) = rect
                             AddArea(areas, AreaKind.TimeItem, rect, ":" & r & ":" & l & ":" & i)
                         Next
@@ -213,7 +211,7 @@ Namespace PlexityHide.GTP.WEB
                     If itemRects.ContainsKey(link.First) AndAlso itemRects.ContainsKey(link.Second) Then DrawLink(g, link, itemRects(link.First), itemRects(link.Second))
                 Next
                 For r As Integer = 0 To rows.Count - 1
-                    AddArea(areas, AreaKind.ExtraRow, New Rectangle(0, top + r * rowHeight, width, rowHeight), ":" & r)
+                    AddArea(areas, AreaKind.ExtraRow, bands(r), ":" & r)
                 Next
                 Dim boxes() As AreaKind = {AreaKind.akScaleMoveBack, AreaKind.akScaleIn, AreaKind.akScaleOut, AreaKind.akScaleMoveForward}
                 Dim boxLeft() As Integer = {2, width - 58, width - 38, width - 18}

@@ -57,21 +57,19 @@ Public Module Site
         End Using
     End Function
 
-    ' Posts the page's form back as __doPostBack does, with its hidden, checked and given fields.
-    Public Function PostBack(ByVal path As String, ByVal html As String, ByVal target As String, ByVal argument As String, ParamArray fields() As String) As String
+    ' Posts the page's form back as __doPostBack does, with its hidden and checked fields and the given one.
+    Public Function PostBack(ByVal path As String, ByVal html As String, ByVal target As String, ByVal argument As String, Optional ByVal field As String = Nothing, Optional ByVal value As String = Nothing) As String
         Dim form As New NameValueCollection
         For Each input As Match In Regex.Matches(html, "<input[^>]*>")
             Dim name As Match = Regex.Match(input.Value, "name=""([^""]*)""")
-            Dim value As Match = Regex.Match(input.Value, "value=""([^""]*)""")
+            Dim given As Match = Regex.Match(input.Value, "value=""([^""]*)""")
             If input.Value.Contains("type=""hidden""") OrElse input.Value.Contains("checked") Then
-                form(name.Groups(1).Value) = If(value.Success, WebUtility.HtmlDecode(value.Groups(1).Value), "on")
+                form(name.Groups(1).Value) = If(given.Success, WebUtility.HtmlDecode(given.Groups(1).Value), "on")
             End If
         Next
         form("__EVENTTARGET") = target
         form("__EVENTARGUMENT") = argument
-        For i As Integer = 0 To fields.Length - 1 Step 2
-            If fields(i + 1) Is Nothing Then form.Remove(fields(i)) Else form(fields(i)) = fields(i + 1)
-        Next
+        If field IsNot Nothing Then form(field) = value
         Using client As New WebClient
             Return System.Text.Encoding.UTF8.GetString(client.UploadValues(Url(path), form))
         End Using
