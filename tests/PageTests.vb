@@ -20,16 +20,19 @@ Public Class PageTests
         Assert.Equal(gantts, Regex.Matches(html, "<div id=""Gantt_ASP\d""").Count)
     End Sub
 
-    ' A PNG file named by filename is sent and deleted; asked for again, its name is unknown.
+    ' A PNG file in the sites' temp folder named by filename is sent and deleted; asked for again,
+    ' its name is unknown. One outside that folder is neither sent nor deleted.
     <Theory>
     <InlineData("001_PlexityHide")>
     <InlineData("002_Sample2")>
     <InlineData("003_MainSample")>
     <InlineData("004_PlexityHide")>
     Public Sub GTPImgSendsPngFileOnceThenNothing(ByVal part As String)
-        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        Dim file As String = Path.Combine(TempDir, Guid.NewGuid().ToString("N") & ".png")
+        Dim outside As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
         Using bmp As New Bitmap(3, 2)
             bmp.Save(file, ImageFormat.Png)
+            bmp.Save(outside, ImageFormat.Png)
         End Using
         Dim page As String = Url(part & "/PlexityHide/GTP/WEB/GTPImg.aspx?filename=" & file)
         Using client As New WebClient
@@ -38,6 +41,9 @@ Public Class PageTests
             Assert.Equal(New Size(3, 2), New Bitmap(New MemoryStream(data)).Size)
             Assert.False(IO.File.Exists(file))
             Assert.Empty(client.DownloadData(page))
+            Assert.Empty(client.DownloadData(Url(part & "/PlexityHide/GTP/WEB/GTPImg.aspx?filename=" & outside)))
+            Assert.True(IO.File.Exists(outside))
+            IO.File.Delete(outside)
         End Using
     End Sub
 End Class

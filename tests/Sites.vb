@@ -6,7 +6,7 @@ Imports System.Net.Sockets
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Starts the four sites with serve.sh on a free loopback port and ends them afterwards.
+' Starts the four sites with serve.sh on a free loopback port, with a temp folder of their own, and ends them afterwards.
 Public Class SitesFixture
     Implements IDisposable
     Private ReadOnly mServer As Process
@@ -20,7 +20,10 @@ Public Class SitesFixture
         While Not File.Exists(Path.Combine(root, "serve.sh"))
             root = Path.GetDirectoryName(root.TrimEnd("/"c))
         End While
-        mServer = Process.Start(New ProcessStartInfo("bash", "serve.sh " & Site.Port) With {.WorkingDirectory = root, .UseShellExecute = False})
+        Site.TempDir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim start As New ProcessStartInfo("bash", "serve.sh " & Site.Port) With {.WorkingDirectory = root, .UseShellExecute = False}
+        start.EnvironmentVariables("TMPDIR") = Site.TempDir
+        mServer = Process.Start(start)
         Dim deadline As Date = Date.Now.AddMinutes(3)
         Do
             Try
@@ -35,6 +38,7 @@ Public Class SitesFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         Process.Start("kill", "-TERM " & mServer.Id).WaitForExit()
         mServer.WaitForExit(20000)
+        Directory.Delete(Site.TempDir, True)
     End Sub
 End Class
 
@@ -46,6 +50,7 @@ End Class
 ' Requests to the served sites, as a browser makes them.
 Public Module Site
     Public Port As Integer
+    Public TempDir As String
 
     Public Function Url(ByVal path As String) As String
         Return "http://127.0.0.1:" & Port & "/" & path.TrimStart("/"c)

@@ -31,7 +31,7 @@ Public Class GTPImg
         Dim ms As System.IO.MemoryStream = CType(Me.Page.Cache.Get(sFile), System.IO.MemoryStream)
         If ms Is Nothing Then
             Dim img As System.Drawing.Image = Nothing
-            If System.IO.File.Exists(sFile) Then
+            If System.IO.File.Exists(sFile) AndAlso Path.GetFullPath(sFile).StartsWith(Path.GetTempPath(), StringComparison.Ordinal) Then
                 img = System.Drawing.Image.FromFile(sFile)
                 Try
                     Response.ContentType = "image/png"

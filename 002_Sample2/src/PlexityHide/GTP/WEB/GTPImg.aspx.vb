@@ -23,7 +23,7 @@ Namespace PlexityHide.GTP.WEB
 				Exit Sub
 			End If
 			Dim img As System.Drawing.Image = Nothing
-			If System.IO.File.Exists(FileName) Then
+			If System.IO.File.Exists(FileName) AndAlso Path.GetFullPath(FileName).StartsWith(Path.GetTempPath(), StringComparison.Ordinal) Then
 				img = System.Drawing.Image.FromFile(FileName)
 				Try
 					Response.ContentType = "image/png"

@@ -35,7 +35,7 @@ Public Class GTPImg
             Dim img As System.Drawing.Image
 
             img = Nothing
-            If System.IO.File.Exists(s) Then
+            If System.IO.File.Exists(s) AndAlso System.IO.Path.GetFullPath(s).StartsWith(System.IO.Path.GetTempPath(), StringComparison.Ordinal) Then
                 img = System.Drawing.Image.FromFile(s)
                 Try
                     Response.ContentType = "image/png"

@@ -24,7 +24,7 @@ Namespace PlexityHide.GTP.WEB
                 MemoryStream.WriteTo(Response.OutputStream)
             Else
                 Dim NewImage As Image = Nothing
-                If File.Exists(FileString) Then
+                If File.Exists(FileString) AndAlso Path.GetFullPath(FileString).StartsWith(Path.GetTempPath(), StringComparison.Ordinal) Then
                     NewImage = Image.FromFile(FileString)
 
                     Try
