@@ -307,6 +307,8 @@ Namespace Sample1
 
             'disegna il contenuto del gantt (dentro) all'immagine temporanea
             Gantt_ASP1.Gantt.Grid.DrawToGraphic(bmpg)
+            bmpg.Dispose()
+            bmp.Dispose()
 
             Dim RowRect2 As Rectangle = GanttRow.FromGridNode(Gantt_ASP1.Gantt.Grid.GridStructure.TopNode).Rect()
 

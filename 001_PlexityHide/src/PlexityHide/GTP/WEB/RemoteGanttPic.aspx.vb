@@ -42,6 +42,7 @@ Public Class GTPImg
                     img.Dispose()
                     File.Delete(sFile)
                 Catch ex As Exception
+                    img.Dispose()
                     If ex.Message <> "" Then
                     End If
                 End Try

@@ -33,6 +33,7 @@ Namespace PlexityHide.GTP.WEB
 					img.Dispose()
 					System.IO.File.Delete(FileName)
 				Catch ex As Exception
+					img.Dispose()
 					If ex.Message <> "" Then
 					End If
 				End Try

@@ -45,6 +45,7 @@ Public Class GTPImg
                     img.Dispose()
                     System.IO.File.Delete(s)
                 Catch ex As Exception
+                    img.Dispose()
                     If ex.Message <> "" Then
                     End If
                 End Try

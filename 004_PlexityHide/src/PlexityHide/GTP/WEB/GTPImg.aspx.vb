@@ -37,6 +37,7 @@ Namespace PlexityHide.GTP.WEB
                         NewImage.Dispose()
                         File.Delete(FileString)
                     Catch e1 As System.Exception
+                        NewImage.Dispose()
                         Select Case e1.Message
                             Case ""
                         End Select
