@@ -34,14 +34,15 @@ Public Class PageTests
             bmp.Save(file, ImageFormat.Png)
             bmp.Save(outside, ImageFormat.Png)
         End Using
-        Dim page As String = Url(part & "/PlexityHide/GTP/WEB/GTPImg.aspx?filename=" & file)
+        Dim imagePage As String = Url(part & "/PlexityHide/GTP/WEB/GTPImg.aspx?filename=")
+        Dim page As String = imagePage & file
         Using client As New WebClient
             Dim data() As Byte = client.DownloadData(page)
             Assert.Equal("image/png", client.ResponseHeaders("Content-Type"))
             Assert.Equal(New Size(3, 2), New Bitmap(New MemoryStream(data)).Size)
             Assert.False(IO.File.Exists(file))
             Assert.Empty(client.DownloadData(page))
-            Assert.Empty(client.DownloadData(Url(part & "/PlexityHide/GTP/WEB/GTPImg.aspx?filename=" & outside)))
+            Assert.Empty(client.DownloadData(imagePage & outside))
             Assert.True(IO.File.Exists(outside))
             IO.File.Delete(outside)
         End Using
