@@ -21,11 +21,11 @@ Namespace Sample2
 			Return gn
 		End Function
 
-		Private Function AddDemoTimeItem(ByVal gn As GridNode, ByVal start As Integer, ByVal stop_Renamed As Integer, ByVal c1 As System.Drawing.Color, ByVal c2 As System.Drawing.Color, ByVal ts As TimeItemStyle) As TimeItem
+		Private Function AddDemoTimeItem(ByVal gn As GridNode, ByVal start As Integer, ByVal [stop] As Integer, ByVal c1 As System.Drawing.Color, ByVal c2 As System.Drawing.Color, ByVal ts As TimeItemStyle) As TimeItem
 			Dim ti As TimeItem = GanttRow.FromGridNode(gn).Layers(0).AddNewTimeItem()
 
 			ti.Start = Gantt_ASP1.Gantt.DateScaler.StartTime.AddDays(start)
-			ti.Stop = ti.Start.AddDays(stop_Renamed)
+			ti.Stop = ti.Start.AddDays([stop])
 			ti.TimeItemLayout = New TimeItemLayout()
 			ti.TimeItemLayout.Color = c1
 			ti.TimeItemLayout.GradientColor = c2
@@ -54,13 +54,13 @@ Namespace Sample2
 
 			Dim ti99 As TimeItem = AddDemoTimeItem(AddDemoRow(root1, "High", "x14", ""), 11, 1, Color.Black, Color.DarkGray, TimeItemStyle.ts_Progress)
 
-			Dim ti5 As GridNode = AddDemoRow(root1, "High", "x15", "")
+			Dim node15 As GridNode = AddDemoRow(root1, "High", "x15", "")
 
-			Dim ti6 As GridNode = AddDemoRow(Nothing, "High", "x2", "")
-			Dim ti61 As GridNode = AddDemoRow(Nothing, "High", "x3", "")
-			Dim ti62 As GridNode = AddDemoRow(Nothing, "High", "x4", "")
-			Dim ti63 As GridNode = AddDemoRow(Nothing, "High", "x5", "")
-			Dim ti64 As GridNode = AddDemoRow(Nothing, "High", "x6", "")
+			Dim node2 As GridNode = AddDemoRow(Nothing, "High", "x2", "")
+			Dim node3 As GridNode = AddDemoRow(Nothing, "High", "x3", "")
+			Dim node4 As GridNode = AddDemoRow(Nothing, "High", "x4", "")
+			Dim node5 As GridNode = AddDemoRow(Nothing, "High", "x5", "")
+			Dim node6 As GridNode = AddDemoRow(Nothing, "High", "x6", "")
 			AddDemoRow(Nothing, "High", "x6", "")
 			AddDemoRow(Nothing, "High", "x6", "")
 			AddDemoRow(Nothing, "High", "x6", "")
