@@ -137,7 +137,7 @@ Namespace Sample2
 			CellLayout1.Font = New System.Drawing.Font("Times New Roman", 8.0!, System.Drawing.FontStyle.Underline)
 			CellLayout1.FontColor = System.Drawing.SystemColors.ControlText
 			CellLayout1.HeaderBackgroundColor = System.Drawing.Color.LightCoral
-			CellLayout1.HeaderBackgroundGradiantColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(128, Byte), Integer))
+			CellLayout1.HeaderBackgroundGradiantColor = System.Drawing.Color.FromArgb(255, 192, 128)
 			CellLayout1.HorzAlign = System.Drawing.StringAlignment.Near
 			CellLayout1.ImageIndex_Select = -1
 			CellLayout1.ImageIndex_UnSelect = -1
@@ -287,7 +287,7 @@ Namespace Sample2
 			Me.gantt_ASPSettings1.Gantt.Location = New System.Drawing.Point(0, 0)
 			Me.gantt_ASPSettings1.Gantt.Name = "Gantt"
 			Me.gantt_ASPSettings1.Gantt.PyjamasColor = System.Drawing.Color.Snow
-			Me.gantt_ASPSettings1.Gantt.PyjamasGradientColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(128, Byte), Integer))
+			Me.gantt_ASPSettings1.Gantt.PyjamasGradientColor = System.Drawing.Color.FromArgb(255, 192, 128)
 			Me.gantt_ASPSettings1.Gantt.Size = New System.Drawing.Size(432, 456)
 			Me.gantt_ASPSettings1.Gantt.TabIndex = 0
 			Me.gantt_ASPSettings1.Gantt.TodayLine = True

@@ -47,7 +47,7 @@ Public Class WebForm1
         CellLayout_ASP1.BackgroundUse = True
         CellLayout_ASP1.DeSelectedColor = System.Drawing.SystemColors.Highlight
         CellLayout_ASP1.EndEllipsis = False
-        CellLayout_ASP1.Font = New System.Drawing.Font("OCRB", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        CellLayout_ASP1.Font = New System.Drawing.Font("OCRB", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0)
         CellLayout_ASP1.FontColor = System.Drawing.Color.Purple
         CellLayout_ASP1.HeaderBackgroundColor = System.Drawing.Color.DarkKhaki
         CellLayout_ASP1.HeaderBackgroundGradiantColor = System.Drawing.SystemColors.ControlLight

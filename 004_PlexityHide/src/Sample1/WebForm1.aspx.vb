@@ -80,9 +80,9 @@ Namespace Sample1
             CellLayout1.BackgroundUse = False
             CellLayout1.DeSelectedColor = System.Drawing.SystemColors.Highlight
             CellLayout1.EndEllipsis = False
-            CellLayout1.Font = New System.Drawing.Font("Comic Sans MS", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+            CellLayout1.Font = New System.Drawing.Font("Comic Sans MS", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, 0)
             CellLayout1.FontColor = System.Drawing.SystemColors.ControlText
-            CellLayout1.HeaderBackgroundColor = System.Drawing.Color.FromArgb(CType(255, Byte), CType(192, Byte), CType(192, Byte))
+            CellLayout1.HeaderBackgroundColor = System.Drawing.Color.FromArgb(255, 192, 192)
             CellLayout1.HeaderBackgroundGradiantColor = System.Drawing.SystemColors.ControlLight
             CellLayout1.HorzAlign = System.Drawing.StringAlignment.Near
             CellLayout1.ImageIndex_Select = -1
@@ -184,7 +184,7 @@ Namespace Sample1
             Me.gantt_ASPSettings1.Gantt.Location = New System.Drawing.Point(0, 0)
             Me.gantt_ASPSettings1.Gantt.Name = "Gantt"
             Me.gantt_ASPSettings1.Gantt.PyjamasColor = System.Drawing.Color.BurlyWood
-            Me.gantt_ASPSettings1.Gantt.PyjamasGradientColor = System.Drawing.Color.FromArgb(CType(255, Byte), CType(192, Byte), CType(192, Byte))
+            Me.gantt_ASPSettings1.Gantt.PyjamasGradientColor = System.Drawing.Color.FromArgb(255, 192, 192)
             Me.gantt_ASPSettings1.Gantt.Size = New System.Drawing.Size(632, 392)
             Me.gantt_ASPSettings1.Gantt.TabIndex = 0
             Me.gantt_ASPSettings1.Gantt.TodayLine = True
