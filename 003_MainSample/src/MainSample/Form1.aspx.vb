@@ -342,7 +342,7 @@ Public Class WebForm1
     Protected Label12 As System.Web.UI.WebControls.Label
     Protected WithEvents RBLTimeItemArea As System.Web.UI.WebControls.RadioButtonList
 
-    Private Sub RadioButtonList1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RBLTimeItemArea.SelectedIndexChanged
+    Private Sub RBLTimeItemArea_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RBLTimeItemArea.SelectedIndexChanged
 
     End Sub
 
