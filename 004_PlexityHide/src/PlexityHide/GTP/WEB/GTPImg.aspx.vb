@@ -17,11 +17,11 @@ Namespace PlexityHide.GTP.WEB
         Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
             Dim FileString As String = Request.QueryString.Get("filename")
 
-            Dim MemoryStream As MemoryStream = Me.Page.Cache.Get(FileString)
+            Dim MS As MemoryStream = Me.Page.Cache.Get(FileString)
 
-            If Not MemoryStream Is Nothing Then
+            If Not MS Is Nothing Then
                 Response.ContentType = "image/png"
-                MemoryStream.WriteTo(Response.OutputStream)
+                MS.WriteTo(Response.OutputStream)
             Else
                 Dim NewImage As Image = Nothing
                 If File.Exists(FileString) AndAlso Path.GetFullPath(FileString).StartsWith(Path.GetTempPath(), StringComparison.Ordinal) Then
