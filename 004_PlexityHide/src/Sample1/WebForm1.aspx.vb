@@ -295,7 +295,7 @@ Namespace Sample1
                 i += 1
             Loop While i <= 14
 
-            If (Not (firsttimeItem Is Nothing)) AndAlso Not (thirdTimeItem Is Nothing) Then
+            If firsttimeItem IsNot Nothing AndAlso thirdTimeItem IsNot Nothing Then
                 tmplink = Gantt_ASP1.Gantt.TimeItemLinks.AddLink(firsttimeItem, thirdTimeItem)
                 tmplink.TimeItemLinkStyle = TimeItemLinkStyle.DotLine
                 tmplink.TimeItemLinkDrawStyle = TimeItemLinkDrawStyle.VertAndHorzLine
