@@ -43,8 +43,6 @@ Public Class GTPImg
                     File.Delete(sFile)
                 Catch ex As Exception
                     img.Dispose()
-                    If ex.Message <> "" Then
-                    End If
                 End Try
             End If
         Else

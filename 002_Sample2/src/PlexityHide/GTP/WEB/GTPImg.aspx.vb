@@ -34,8 +34,6 @@ Namespace PlexityHide.GTP.WEB
 					System.IO.File.Delete(FileName)
 				Catch ex As Exception
 					img.Dispose()
-					If ex.Message <> "" Then
-					End If
 				End Try
 			End If
 

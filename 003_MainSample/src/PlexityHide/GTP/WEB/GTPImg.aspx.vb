@@ -46,8 +46,6 @@ Public Class GTPImg
                     System.IO.File.Delete(s)
                 Catch ex As Exception
                     img.Dispose()
-                    If ex.Message <> "" Then
-                    End If
                 End Try
             End If
         End If

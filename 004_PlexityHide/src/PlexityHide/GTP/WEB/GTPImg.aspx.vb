@@ -38,9 +38,6 @@ Namespace PlexityHide.GTP.WEB
                         File.Delete(FileString)
                     Catch e1 As System.Exception
                         NewImage.Dispose()
-                        Select Case e1.Message
-                            Case ""
-                        End Select
                     End Try
                 End If
             End If
